@@ -1,5 +1,5 @@
-Imports MagLib
-Imports PdfLib
+Imports MagLibTest
+Imports PdfLibTest
 Imports System.IO.Ports
 Imports IDParser_VB.BuffMgr
 

@@ -17,6 +17,7 @@ namespace PdfLibTest
 		/// not recognised. 1 means an exception was caught during field extraction.
 		/// </summary>
 		public static int Problem;	//0 means there was no problem
+		public static int KeyResponse;
 
 		public static string State_DL, 
 			City_DL, 

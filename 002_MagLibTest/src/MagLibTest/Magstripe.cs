@@ -18,6 +18,7 @@ namespace MagLibTest
         /// returns 0x56 without storing it here.
         /// </summary>
         public static int Problem;
+        public static int KeyResponse;
         public static string stateP_DL;
         public static string cityP_DL;
         public static string addrP_DL;
