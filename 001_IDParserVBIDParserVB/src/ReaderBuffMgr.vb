@@ -6,8 +6,8 @@ Namespace Global.IDParser_VB.BuffMgr
     ''' </summary>
     Public Class ReaderBuffMgr
 
-        ' Room for the form's 2000-byte buffers, plus the bytes that the form reads past a frame.
-        Public Shared RawBytes As Byte() = New Byte(2004) {}
+        ' Room for a 2000-byte frame, plus the zero that the form writes after it.
+        Public Shared RawBytes As Byte() = New Byte(2000) {}
         Public Shared PrevLng As Integer = 0
         ' The write position of the next chunk.
         Public Shared count As Integer = 0

@@ -87,9 +87,9 @@ Partial Public Class frmMain
         ' match and the byte at PrevLng - 1 is 4. Keep the header tests ahead of the trailing-byte
         ' test: AndAlso then reads the PrevLng - 1 index only after the header has matched.
         If ReaderBuffMgr.RawBytes(ss1) = 1 AndAlso ReaderBuffMgr.RawBytes(ss2) = 2 AndAlso ReaderBuffMgr.RawBytes(ss3) = 93 AndAlso ReaderBuffMgr.RawBytes(MBD) = 76 AndAlso ReaderBuffMgr.RawBytes(ReaderBuffMgr.PrevLng - 1) = 4 Then
-            Array.Resize(buff, ReaderBuffMgr.PrevLng)
+            Array.Resize(buff, ReaderBuffMgr.PrevLng - 4)
             ReaderBuffMgr.RawBytes(ReaderBuffMgr.PrevLng) = 0
-            Array.Copy(ReaderBuffMgr.RawBytes, 4, buff, 0, ReaderBuffMgr.PrevLng)
+            Array.Copy(ReaderBuffMgr.RawBytes, 4, buff, 0, ReaderBuffMgr.PrevLng - 4)
             ' Resetting PrevLng and count starts the next frame from scratch. It also leaves
             ' PrevLng at 0 for the checks below in this same call.
             ReaderBuffMgr.PrevLng = 0
@@ -112,9 +112,9 @@ Partial Public Class frmMain
         ' Same frame shape as above, but a fourth byte of 77 routes the data to the magstripe
         ' parser.
         If ReaderBuffMgr.RawBytes(ss1) = 1 AndAlso ReaderBuffMgr.RawBytes(ss2) = 2 AndAlso ReaderBuffMgr.RawBytes(ss3) = 93 AndAlso ReaderBuffMgr.RawBytes(MBD) = 77 AndAlso ReaderBuffMgr.RawBytes(ReaderBuffMgr.PrevLng - 1) = 4 Then
-            Array.Resize(MagBuff, ReaderBuffMgr.PrevLng)
+            Array.Resize(MagBuff, ReaderBuffMgr.PrevLng - 4)
             ReaderBuffMgr.RawBytes(ReaderBuffMgr.PrevLng) = 0
-            Array.Copy(ReaderBuffMgr.RawBytes, 4, MagBuff, 0, ReaderBuffMgr.PrevLng)
+            Array.Copy(ReaderBuffMgr.RawBytes, 4, MagBuff, 0, ReaderBuffMgr.PrevLng - 4)
             ReaderBuffMgr.PrevLng = 0
             ReaderBuffMgr.count = 0
             Try
@@ -348,9 +348,9 @@ Partial Public Class frmMain
             comport.DataBits = 8
             comport.StopBits = StopBits.One
             comport.Parity = Parity.None
-            ' portz must hold a port name before this runs. The assignment sits outside the Try.
-            comport.PortName = portz
+            ' A port that is not chosen yet fails here and is reported like a failed Open.
             Try
+                comport.PortName = portz
                 comport.Open()
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Port already in use")

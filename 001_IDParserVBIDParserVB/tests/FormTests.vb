@@ -66,6 +66,27 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub OpenPort_without_a_chosen_port_reports_it_and_stays_closed()
+        frmMain.portz = Nothing
+        Dim shown As String = Nothing
+        Using form = ShownMain(), closer As New Timer With {.Interval = 100}
+            ' Closes the message box, which waits for a click.
+            AddHandler closer.Tick, Sub()
+                                        For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot form).ToList()
+                                            shown = box.Text
+                                            box.Close()
+                                        Next
+                                    End Sub
+            closer.Start()
+            Click(form, "btnOpenPort")
+
+            Assert.Equal("Port already in use", shown)
+            Assert.Equal("&Open Port", Find(form, "btnOpenPort").Text)
+            Assert.True(Find(form, "btnMagTest").Enabled)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SelectPort_OK_stores_the_port_name()
         Using form As New frmSettings()
             form.Show()

@@ -39,6 +39,14 @@ namespace MagLibTest.Tests
             Assert.Equal(Track2, Magstripe.track2);
         }
 
+        [Fact]
+        public void ParseDL_does_not_answer_an_unlisted_swipe_with_an_earlier_code()
+        {
+            Magstripe.Check_Valid_DL_swipe(Encoding.ASCII.GetBytes(";9990000001234"));
+
+            Assert.Equal(0, Parse(Track1 + ";9990000001234567=0702?" + Track3));
+        }
+
         [Theory]
         [InlineData(";123?", 2)]
         [InlineData(";6360510001234567=0702?", 0x56)]

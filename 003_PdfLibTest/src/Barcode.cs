@@ -624,8 +624,7 @@ namespace PdfLibTest
             }
             catch
             {
-                // Execution continues after the catch. The fields below still get overwritten, and
-                // the checks at the end can reset Problem to 0.
+                // Execution continues after the catch. The fields below still get overwritten.
                 Problem = 1;
                 State_DL = "ERR";
                 City_DL = "ERR";
@@ -665,21 +664,22 @@ namespace PdfLibTest
             Crypto2 = "DF9";
             Crypto3 = "DFA";
             #endregion
-            // A match anywhere in the text sets the state and clears every flag, including status
-            // 1 from an exception.
+            // Only when neither state element was read, a match anywhere in the text sets the
+            // state and clears the state flag.
+            bool stateUnread = (Problem & 0x10) == 0x10;
             i = text.IndexOf(@"91FL");
-            if (i != -1)
+            if (i != -1 && stateUnread)
             {
                 State_DL = @"FL";
-                Problem = 0;
+                Problem &= ~0x000010;
             }
 
             // This is tested after the previous check, so NJ wins when both strings occur.
             i = text.IndexOf(@"PAS");
-            if (i != -1)
+            if (i != -1 && stateUnread)
             {
                 State_DL = @"NJ";
-                Problem = 0;
+                Problem &= ~0x000010;
             }
             return Problem;
         }

@@ -34,6 +34,15 @@ namespace PdfLibTest.Tests
             Assert.Equal("NY", Barcode.State_DL);
         }
 
+        [Theory]
+        [InlineData("636011013DAG12 PASTURE RD3DAJNY3", 0x08, "NY")]
+        [InlineData("636011013DAG12 PASTURE RD3DAIALBANY3", 0, "NJ")]
+        public void Parse417_takes_a_state_marker_only_when_no_state_element_was_read(string text, int code, string state)
+        {
+            Assert.Equal(code, Parse(text));
+            Assert.Equal(state, Barcode.State_DL);
+        }
+
         [Fact]
         public void Parse417_leaves_every_field_empty_for_an_unlisted_prefix()
         {

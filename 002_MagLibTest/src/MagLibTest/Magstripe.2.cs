@@ -241,6 +241,7 @@ namespace MagLibTest
 
             // Same text as track2. The length and prefix tests below all use this copy.
             TraCk2 = To_ASCII_Str(track2_bytes);
+            Problem = 0;
             // A track 2 shorter than 10 characters returns 0x02 at once. By then the track strings
             // are set and every field has been cleared, but nothing has been parsed.
             if (TraCk2.Length < 10) { Problem = 0x02; return Problem; }
@@ -577,8 +578,8 @@ namespace MagLibTest
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
         private static int Parse3State(byte[] iInputString)
         {
-            // Problem is shared state. This call sets it to 0 and returns 0, or 1 from the catch.
-            Problem = 0;
+            // Returns 0, or 1 from the catch. ParseDL ORs the result into Problem.
+            int iResult = 0;
             int iI2_pos; int iI3_pos; int iI4_pos;
             int iR; byte[] iBuff = new byte[36]; byte[] iStreet = new byte[35]; byte[] iCity = new byte[14];
 
@@ -642,9 +643,9 @@ namespace MagLibTest
                 if (iR == iI3_pos + 34) { iStreet[iR - iI3_pos] = RemCnt; }
                 addrP_DL = To_ASCII_Str(iStreet);
             }
-            catch { stateP_DL = StringTable.Get(644); cityP_DL = StringTable.Get(1178); addrP_DL = StringTable.Get(1196); Problem = 0x01; }
+            catch { stateP_DL = StringTable.Get(644); cityP_DL = StringTable.Get(1178); addrP_DL = StringTable.Get(1196); iResult = 0x01; }
 
-            return Problem;
+            return iResult;
         }
 
         /// <summary>
@@ -657,12 +658,12 @@ namespace MagLibTest
         private static int Parse3Track2(byte[] iInputString, string iTrack)
         {
             // Each track 2 field is set from its string table entry. The result is always 0.
-            Problem = 0;
+            int iResult = 0;
             LicenseNumber = StringTable.Get(1238);
             expP_DL = StringTable.Get(1262);
             BirthMonthDay = StringTable.Get(1282);
             dobyearP_DL = StringTable.Get(1294);
-            return Problem;
+            return iResult;
         }
 
         /// <summary>
@@ -674,7 +675,7 @@ namespace MagLibTest
         private static int Parse3Track3(byte[] iInputString)
         {
             // Each track 3 field is set from its string table entry. The result is always 0.
-            Problem = 0;
+            int iResult = 0;
             zipP_DL = StringTable.Get(1306);
             ClassP_DL = StringTable.Get(1320);
             EndorsementsP_DL = StringTable.Get(1330);
@@ -684,7 +685,7 @@ namespace MagLibTest
             WeightP_DL = StringTable.Get(1364);
             HairP_DL = StringTable.Get(1374);
             EyeColor = StringTable.Get(1384);
-            return Problem;
+            return iResult;
         }
 
         /// <summary>

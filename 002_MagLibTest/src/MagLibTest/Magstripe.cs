@@ -153,6 +153,7 @@ namespace MagLibTest
 
 
             track2Text = To_ASCII_Str(track2Data);
+            Problem = 0;
 
             // Fewer than 10 characters cannot match any prefix below. Problem is set to 2 and
             // returned, with all holder fields already empty.
@@ -883,7 +884,7 @@ namespace MagLibTest
         /// </summary>
         static int ParseTrack1(byte[] uid1)
         {
-            Problem = 0;
+            int result = 0;
 
 
 
@@ -1017,10 +1018,10 @@ namespace MagLibTest
                 stateP_DL = "";
                 cityP_DL = "";
                 addrP_DL = "";
-                Problem = 1;
+                result = 1;
             }
 
-            return Problem;
+            return result;
 
         }
 
@@ -1030,13 +1031,13 @@ namespace MagLibTest
         /// </summary>
         static int ParseTrack2(byte[] uid1, string uid2)
         {
-            Problem = 0;
+            int result = 0;
             dlP_DL = "";
             expP_DL = "";
             dobMMDDP_DL = "";
             dobyearP_DL = "";
 
-            return Problem;
+            return result;
         }
 
         /// <summary>
@@ -1044,7 +1045,7 @@ namespace MagLibTest
         /// </summary>
         static int ParseTrack3(byte[] uid3)
         {
-            Problem = 0;
+            int result = 0;
             zipP_DL = "";
             ClassP_DL = "";
             EndorsementsP_DL = "";
@@ -1055,7 +1056,7 @@ namespace MagLibTest
             HairP_DL = "";
             EyeP_DL = "";
 
-            return Problem;
+            return result;
         }
 
 
