@@ -38,10 +38,10 @@ namespace MagBuffer
             try
             {
                 MagStr = ByteArray2Str(MagData);
-                int FirstCut= MagStr.IndexOf((char)0x25);//find start index
-                int SecondCut = MagStr.IndexOf((char)0x3F);//find second index
-                int ThirdCut = MagStr.IndexOf((char)0x3F,SecondCut+1);//find third index
-                int LastCut = MagStr.IndexOf((char)0x3F, ThirdCut + 1);//find fourth index
+                int FirstCut= MagStr.IndexOf('%');//find start index
+                int SecondCut = MagStr.IndexOf('?');//find second index
+                int ThirdCut = MagStr.IndexOf('?',SecondCut+1);//find third index
+                int LastCut = MagStr.IndexOf('?', ThirdCut + 1);//find fourth index
                 int track1Len = SecondCut - FirstCut ;
                 int track2Len = ThirdCut - SecondCut;
                 int track3Len = LastCut - ThirdCut;
