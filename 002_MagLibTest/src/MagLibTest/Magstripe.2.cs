@@ -88,7 +88,7 @@ namespace MagLibTest
         public static string ScannerSN;
 
         // A string to store the track 2 text
-        private static string TraCk2;
+        private static string track2Text;
 
         /// <summary>
         /// These arrays are replaced by the divider's arrays on every successful split. The
@@ -116,10 +116,10 @@ namespace MagLibTest
         /// <summary>
         /// read one driver's license that is on the device.
         /// </summary>
-        /// <param name="bufM_b"></param>
+        /// <param name="swipe"></param>
         /// <returns></returns>
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
-        public int ParseDL(byte[] bufM_b)
+        public int ParseDL(byte[] swipe)
         {
             
             // Each key is a track 2 prefix paired with the state string that the matching block
@@ -207,7 +207,7 @@ namespace MagLibTest
             string iStateState40 = StringTable.Get(954);
 
             // splitter
-            int bRetS_b = MagBuffer.Divider.Divide3(bufM_b);
+            int bRetS_b = MagBuffer.Divider.Divide3(swipe);
             // A failed split returns -1 before any field is cleared, so the previous swipe's
             // values are still readable.
             if (bRetS_b == -1) { return bRetS_b; }
@@ -240,154 +240,154 @@ namespace MagLibTest
             EyeColor = "";
 
             // Same text as track2. The length and prefix tests below all use this copy.
-            TraCk2 = To_ASCII_Str(track2_bytes);
+            track2Text = To_ASCII_Str(track2_bytes);
             Problem = 0;
             // A track 2 shorter than 10 characters returns 0x02 at once. By then the track strings
             // are set and every field has been cleared, but nothing has been parsed.
-            if (TraCk2.Length < 10) { Problem = 0x02; return Problem; }
+            if (track2Text.Length < 10) { Problem = 0x02; return Problem; }
 
             // The prefix blocks are separate ifs, not else-ifs, so every key is tested. If two
             // keys both prefix the same track, both blocks run and the later one's fields and
             // state win.
-            if (TraCk2.StartsWith(iStateKey))
+            if (track2Text.StartsWith(iStateKey))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 // This assignment must come after Parse3State, which sets stateP_DL from track 1
                 // bytes. The table value for the matched key replaces it.
                 stateP_DL = iStateState;
             }
             // As with the first key, this block never calls Parse3Track3, so the zip code and
             // physical fields stay empty.
-            if (TraCk2.StartsWith(iStateKey2))
+            if (track2Text.StartsWith(iStateKey2))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 stateP_DL = iStateState2;
             }
-            if (TraCk2.StartsWith(iStateKey3))
+            if (track2Text.StartsWith(iStateKey3))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState3;
             }
-            if (TraCk2.StartsWith(iStateKey4))
+            if (track2Text.StartsWith(iStateKey4))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState4;
             }
-            if (TraCk2.StartsWith(iStateKey5))
+            if (track2Text.StartsWith(iStateKey5))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState5;
             }
-            if (TraCk2.StartsWith(iStateKey6))
+            if (track2Text.StartsWith(iStateKey6))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState6;
             }
-            if (TraCk2.StartsWith(iStateKey7))
+            if (track2Text.StartsWith(iStateKey7))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState7;
             }
-            if (TraCk2.StartsWith(iStateKey8))
+            if (track2Text.StartsWith(iStateKey8))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState8;
             }
-            if (TraCk2.StartsWith(iStateKey9))
+            if (track2Text.StartsWith(iStateKey9))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState9;
             }
-            if (TraCk2.StartsWith(iStateKey10))
+            if (track2Text.StartsWith(iStateKey10))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState10;
             }
-            if (TraCk2.StartsWith(iStateKey11))
+            if (track2Text.StartsWith(iStateKey11))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState11;
             }
-            if (TraCk2.StartsWith(iStateKey12))
+            if (track2Text.StartsWith(iStateKey12))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState12;
             }
-            if (TraCk2.StartsWith(iStateKey13))
+            if (track2Text.StartsWith(iStateKey13))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState13;
             }
-            if (TraCk2.StartsWith(iStateKey14))
+            if (track2Text.StartsWith(iStateKey14))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState14;
             }
-            if (TraCk2.StartsWith(iStateKey15))
+            if (track2Text.StartsWith(iStateKey15))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState15;
             }
-            if (TraCk2.StartsWith(iStateKey16))
+            if (track2Text.StartsWith(iStateKey16))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState16;
             }
-            if (TraCk2.StartsWith(iStateKey17))
+            if (track2Text.StartsWith(iStateKey17))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState17;
             }
-            if (TraCk2.StartsWith(iStateKey18))
+            if (track2Text.StartsWith(iStateKey18))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState18;
             }
-            if (TraCk2.StartsWith(iStateKey19))
+            if (track2Text.StartsWith(iStateKey19))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState19;
             }
-            if (TraCk2.StartsWith(iStateKey20))
+            if (track2Text.StartsWith(iStateKey20))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 // For this prefix the first character of the license number is dropped: "X1234"
                 // becomes "1234". LicenseNumber needs at least one character here, because
@@ -395,163 +395,163 @@ namespace MagLibTest
                 LicenseNumber = LicenseNumber.Substring(1, LicenseNumber.Length - 1);
                 stateP_DL = iStateState20;
             }
-            if (TraCk2.StartsWith(iStateKey21))
+            if (track2Text.StartsWith(iStateKey21))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState21;
             }
-            if (TraCk2.StartsWith(iStateKey22))
+            if (track2Text.StartsWith(iStateKey22))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState22;
             }
-            if (TraCk2.StartsWith(iStateKey23))
+            if (track2Text.StartsWith(iStateKey23))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState23;
             }
-            if (TraCk2.StartsWith(iStateKey24))
+            if (track2Text.StartsWith(iStateKey24))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState24;
             }
-            if (TraCk2.StartsWith(iStateKey25))
+            if (track2Text.StartsWith(iStateKey25))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState25;
             }
-            if (TraCk2.StartsWith(iStateKey26))
+            if (track2Text.StartsWith(iStateKey26))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState26;
             }
-            if (TraCk2.StartsWith(iStateKey27))
+            if (track2Text.StartsWith(iStateKey27))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState27;
             }
-            if (TraCk2.StartsWith(iStateKey28))
+            if (track2Text.StartsWith(iStateKey28))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState28;
             }
-            if (TraCk2.StartsWith(iStateKey29))
+            if (track2Text.StartsWith(iStateKey29))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState29;
             }
             // Only track 2 is parsed for this key. City, street and the track 3 fields stay empty,
             // and stateP_DL comes only from the table.
-            if (TraCk2.StartsWith(iStateKey30))
+            if (track2Text.StartsWith(iStateKey30))
             {
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 stateP_DL = iStateState30;
             }
-            if (TraCk2.StartsWith(iStateKey31))
+            if (track2Text.StartsWith(iStateKey31))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState31;
             }
-            if (TraCk2.StartsWith(iStateKey32))
+            if (track2Text.StartsWith(iStateKey32))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState32;
 
             }
-            if (TraCk2.StartsWith(iStateKey33))
+            if (track2Text.StartsWith(iStateKey33))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState33;
             }
-            if (TraCk2.StartsWith(iStateKey34))
+            if (track2Text.StartsWith(iStateKey34))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState34;
             }
-            if (TraCk2.StartsWith(iStateKey35))
+            if (track2Text.StartsWith(iStateKey35))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState35;
             }
-            if (TraCk2.StartsWith(iStateKey36))
+            if (track2Text.StartsWith(iStateKey36))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState36;
             }
-            if (TraCk2.StartsWith(iStateKey37))
+            if (track2Text.StartsWith(iStateKey37))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState37;
             }
-            if (TraCk2.StartsWith(iStateKey38))
+            if (track2Text.StartsWith(iStateKey38))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState38;
             }
             // Only track 1 is parsed for this key, so license number, dates and the track 3 fields
             // stay empty.
-            if (TraCk2.StartsWith(iStateKey39))
+            if (track2Text.StartsWith(iStateKey39))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
                 stateP_DL = iStateState39;
             }
-            if (TraCk2.StartsWith(iStateKey40))
+            if (track2Text.StartsWith(iStateKey40))
             {
                 if (Parse3State(track1_bytes) == 1) { Problem |= 0x01; }
-                if (Parse3Track2(track2_bytes, TraCk2) == 1) { Problem |= 0x02; }
+                if (Parse3Track2(track2_bytes, track2Text) == 1) { Problem |= 0x02; }
                 if (Parse3Track3(track3_bytes) == 1) { Problem |= 0x04; }
                 stateP_DL = iStateState40;
             }
             // These prefixes return 0x56 before SetDefaultNames runs, so the name fields stay
             // empty. Any fields filled by a matching key block above are kept.
-            if (TraCk2.StartsWith(StringTable.Get(962))) { return 0x56; }
-            if (TraCk2.StartsWith(StringTable.Get(976))) { return 0x56; }
-            if (TraCk2.StartsWith(StringTable.Get(990))) { return 0x56; }
-            if (TraCk2.StartsWith(StringTable.Get(1004))) { return 0x56; }
-            if (TraCk2.StartsWith(StringTable.Get(1018))) { return 0x56; }
-            if (TraCk2.StartsWith(StringTable.Get(1032))) { return 0x56; }
-            if (TraCk2.StartsWith(StringTable.Get(1040))) { return 0x56; }
-            if (TraCk2.StartsWith(StringTable.Get(1050))) { return 0x56; }
-            if (TraCk2.StartsWith(StringTable.Get(1060))) { return 0x56; }
-            if (TraCk2.StartsWith(StringTable.Get(1070))) { return 0x56; }
-            if (TraCk2.StartsWith(StringTable.Get(1080))) { return 0x56; }
-            if (TraCk2.StartsWith(StringTable.Get(1090))) { return 0x56; }
-            if (TraCk2.StartsWith(StringTable.Get(1100))) { return 0x56; }
-            if (TraCk2.StartsWith(StringTable.Get(1110))) { return 0x56; }
+            if (track2Text.StartsWith(StringTable.Get(962))) { return 0x56; }
+            if (track2Text.StartsWith(StringTable.Get(976))) { return 0x56; }
+            if (track2Text.StartsWith(StringTable.Get(990))) { return 0x56; }
+            if (track2Text.StartsWith(StringTable.Get(1004))) { return 0x56; }
+            if (track2Text.StartsWith(StringTable.Get(1018))) { return 0x56; }
+            if (track2Text.StartsWith(StringTable.Get(1032))) { return 0x56; }
+            if (track2Text.StartsWith(StringTable.Get(1040))) { return 0x56; }
+            if (track2Text.StartsWith(StringTable.Get(1050))) { return 0x56; }
+            if (track2Text.StartsWith(StringTable.Get(1060))) { return 0x56; }
+            if (track2Text.StartsWith(StringTable.Get(1070))) { return 0x56; }
+            if (track2Text.StartsWith(StringTable.Get(1080))) { return 0x56; }
+            if (track2Text.StartsWith(StringTable.Get(1090))) { return 0x56; }
+            if (track2Text.StartsWith(StringTable.Get(1100))) { return 0x56; }
+            if (track2Text.StartsWith(StringTable.Get(1110))) { return 0x56; }
             // Reached only when no 0x56 prefix matched. The name fields are filled only on this
             // path.
             SetDefaultNames();
@@ -691,14 +691,14 @@ namespace MagLibTest
         /// <summary>
         /// Check Valid DL
         /// </summary>
-        /// <param name="buf2_b"></param>
+        /// <param name="swipe"></param>
         /// <returns></returns>
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
-        public static int Check_Valid_DL_swipe(byte[] buf2_b)
+        public static int Check_Valid_DL_swipe(byte[] swipe)
         {
             // 5 is the result when no known prefix matches the swipe.
             Problem = 5;
-            string iBufstr = To_ASCII_Str(buf2_b);
+            string iBufstr = To_ASCII_Str(swipe);
 
             string iStateKey = StringTable.Get(0);
             string iStateKey2 = StringTable.Get(18);

@@ -109,11 +109,11 @@ namespace MagLibTest
         static byte[] track2Data = new byte[108];
         static byte[] track3Data = new byte[108];
 
-        public int ParseDL(byte[] bufM_b)
+        public int ParseDL(byte[] swipe)
         {
             // A -1 returns before any field is cleared, so the getters keep showing the previous
             // swipe's values.
-            int ret = MagBuffer.Divider.Divide3(bufM_b);
+            int ret = MagBuffer.Divider.Divide3(swipe);
             if (ret == -1)
             {
                 return ret;
@@ -825,7 +825,7 @@ namespace MagLibTest
             }
 
             // These prefixes return 0x56 at once. The fields are already cleared, and
-            // update_track_info is not run. None of them matches a block above, so no track was
+            // ClearNameFields is not run. None of them matches a block above, so no track was
             // parsed. Check_Valid_DL_swipe still answers 0 for some of them, for example
             // ;636051000.
             if (track2Text.StartsWith(";636051000"))
@@ -859,7 +859,7 @@ namespace MagLibTest
 
             // This is reached after any matched block and also when no prefix matched at all. In
             // the second case stateP_DL stays empty.
-            update_track_info();
+            ClearNameFields();
 
             return Problem;
 
@@ -868,7 +868,7 @@ namespace MagLibTest
         /// <summary>
         /// Blanks the name fields just before ParseDL returns Problem.
         /// </summary>
-        static void update_track_info()
+        static void ClearNameFields()
         {
             firstnameP_DL = "";
             lastnameP_DL = "";
@@ -882,130 +882,129 @@ namespace MagLibTest
         /// field results go into fixed zero-filled buffers that To_ASCII_Str reads up to the first
         /// zero.
         /// </summary>
-        static int ParseTrack1(byte[] uid1)
+        static int ParseTrack1(byte[] track)
         {
             int result = 0;
 
 
 
-            int tCu, t3d, ttpdi;
+            int fieldStart, addrStart, fieldLength;
             int i = 0;
 
-            byte[] part4a = new byte[36];
-            byte[] part4b = new byte[35];
-            byte[] part5 = new byte[14];
+            byte[] field = new byte[36];
+            byte[] street = new byte[35];
+            byte[] city = new byte[14];
 
-            byte[] part1 = new byte[3];
-            // uid1 must hold at least 3 bytes. These reads come before the try, so a shorter array
+            byte[] state = new byte[3];
+            // track must hold at least 3 bytes. These reads come before the try, so a shorter array
             // throws to the caller instead of yielding 1. Byte 0 is skipped.
-            part1[0] = uid1[1];
-            part1[1] = uid1[2];
+            state[0] = track[1];
+            state[1] = track[2];
             // The zero ends the string in To_ASCII_Str, so the state is at most 2 characters. For
             // example, bytes {x, 'A', 'Z', ...} give "AZ".
-            part1[2] = 0;
-            stateP_DL = To_ASCII_Str(part1);
+            state[2] = terminator;
+            stateP_DL = To_ASCII_Str(state);
 
             try
             {
                 i = 3;
                 for ( ; i < 16; i++)
                 {
-                    if (uid1[i] == '^')
+                    if (track[i] == '^')
                     {
-                        part5[i - 3] = 0;
+                        city[i - 3] = terminator;
                         break;
                     }
-                    part5[i - 3] = uid1[i];
+                    city[i - 3] = track[i];
                 }
 
-                // i reaches 16 only when no '^' appeared in 13 bytes. part5[13] is the last slot
+                // i reaches 16 only when no '^' appeared in 13 bytes. city[13] is the last slot
                 // of the 14-byte array, so a 13-character city still ends in a zero. Otherwise i++
                 // steps past the '^'.
                 if (i >= 16)
                 {
-                    part5[i - 3] = terminator;
+                    city[i - 3] = terminator;
                 }
                 else
                 {
                     i++;
                 }
 
-                cityP_DL = To_ASCII_Str(part5);
+                cityP_DL = To_ASCII_Str(city);
 
 
-                tCu = i;
-                ttpdi = 35;
+                fieldStart = i;
+                fieldLength = 35;
                 // A second '^' right after the city means the next field is empty. The caret is
                 // skipped and the window shrinks from 35 to 34 bytes, so the field still ends at
-                // the same byte: old tCu + 35 equals new tCu + 34.
-                if (uid1[tCu] == '^')
+                // the same byte: old fieldStart + 35 equals new fieldStart + 34.
+                if (track[fieldStart] == '^')
                 {
-                    tCu = tCu + 1;
-                    ttpdi = ttpdi - 1;
+                    fieldStart = fieldStart + 1;
+                    fieldLength = fieldLength - 1;
                 }
 
-                i = tCu;
-                for (; i < tCu + ttpdi; i++)
+                i = fieldStart;
+                for (; i < fieldStart + fieldLength; i++)
                 {
-                    if (uid1[i] != '^')
+                    if (track[i] != '^')
                     {
-                        part4a[i - tCu] = uid1[i];
+                        field[i - fieldStart] = track[i];
                     }
                     else
                     {
-                        part4a[i - tCu] = terminator;
+                        field[i - fieldStart] = terminator;
                         break;
                     }
                 }
 
                 // When a '^' broke the loop, i++ steps past it. When 35 bytes were copied with no
-                // '^', part4a[35], the last slot of the 36-byte array, ends the string. A full
-                // 34-byte run after a skipped caret also steps one byte, and part4a[34] is still
+                // '^', field[35], the last slot of the 36-byte array, ends the string. A full
+                // 34-byte run after a skipped caret also steps one byte, and field[34] is still
                 // zero from allocation.
-                if (i < tCu + 35)
+                if (i < fieldStart + 35)
                 {
                     i = i + 1;
                 }
                 else
                 {
-                    part4a[i-tCu] = terminator;
+                    field[i-fieldStart] = terminator;
                 }
 
-                t3d = i;
+                addrStart = i;
 
-                i = t3d;
                 // The address takes up to 34 bytes and ends at '^' or '?'. A '$' becomes a space
                 // when the next byte is neither '^' nor a space, so "12 MAIN ST$APT 4" reads as
                 // "12 MAIN ST APT 4". A '$' followed by '^' or a space ends the address. Reading
-                // uid1[i + 1] can pass the end of the array, and that lands in the catch.
-                for (; i < t3d + 34; i++)
+                // track[i + 1] can pass the end of the array, and that lands in the catch.
+                for (; i < addrStart + 34; i++)
                 {
-                    if ((uid1[i] != '^') && (uid1[i] != '$') && (uid1[i] != '?'))
+                    if ((track[i] != '^') && (track[i] != '$') && (track[i] != '?'))
                     {
-                        part4b[i-t3d] = uid1[i];
+                        street[i-addrStart] = track[i];
                     }
-                    else if ((uid1[i] == '^') || (uid1[i] == '?'))
+                    else if ((track[i] == '^') || (track[i] == '?'))
                     {
-                        part4b[i-t3d] = terminator;
+                        street[i-addrStart] = terminator;
                         break;
                     }
-                    else if ((uid1[i] == '$') && (uid1[i + 1] != '^') && (uid1[i + 1] != ' ') && (uid1[i] != '?'))
+                    else if ((track[i] == '$') && (track[i + 1] != '^') && (track[i + 1] != ' ') && (track[i] != '?'))
                     {
-                        part4b[i-t3d] = (byte)' ';
+                        street[i-addrStart] = (byte)' ';
                     }
                     else
                     {
-                        part4b[i-t3d] = terminator;
+                        street[i-addrStart] = terminator;
                         break;
                     }
                 }
 
-                if (i == t3d + 34)
+                if (i == addrStart + 34)
                 {
-                    part4b[i-t3d] = terminator;
+                    street[i-addrStart] = terminator;
                 }
 
-                addrP_DL = To_ASCII_Str(part4b);
+                addrP_DL = To_ASCII_Str(street);
 
 
 
@@ -1029,23 +1028,21 @@ namespace MagLibTest
         /// This only blanks the licence number, expiry and birth-date fields, and it always returns
         /// 0.
         /// </summary>
-        static int ParseTrack2(byte[] uid1, string uid2)
+        static int ParseTrack2(byte[] track, string trackText)
         {
-            int result = 0;
             dlP_DL = "";
             expP_DL = "";
             dobMMDDP_DL = "";
             dobyearP_DL = "";
 
-            return result;
+            return 0;
         }
 
         /// <summary>
         /// This only blanks the track-3 fields, and it always returns 0.
         /// </summary>
-        static int ParseTrack3(byte[] uid3)
+        static int ParseTrack3(byte[] track)
         {
-            int result = 0;
             zipP_DL = "";
             ClassP_DL = "";
             EndorsementsP_DL = "";
@@ -1056,7 +1053,7 @@ namespace MagLibTest
             HairP_DL = "";
             EyeP_DL = "";
 
-            return result;
+            return 0;
         }
 
 
@@ -1066,118 +1063,118 @@ namespace MagLibTest
         /// distinct. Every prefix is at least 10 characters, so the length test only overrides when
         /// no prefix matched. An empty buffer gives 1, and an unlisted 20-character swipe gives 5.
         /// </summary>
-        public static int Check_Valid_DL_swipe(byte[] buf2_b)
+        public static int Check_Valid_DL_swipe(byte[] swipe)
         {
             Problem = 5;
-            string mag_STRI = To_ASCII_Str(buf2_b);
+            string swipeText = To_ASCII_Str(swipe);
 
-            if (mag_STRI.StartsWith(";63600700012016"))
+            if (swipeText.StartsWith(";63600700012016"))
             {
                 Problem = 0;
             }
 
-            if (mag_STRI.StartsWith(";63600711021620"))
+            if (swipeText.StartsWith(";63600711021620"))
             {
                 Problem = 0;
             }
 
             // This prefix is accepted here, but ParseDL has no block for it.
-            if (mag_STRI.StartsWith(";600273-001001"))
+            if (swipeText.StartsWith(";600273-001001"))
             {
                 Problem = 0;
             }
 
-            if (mag_STRI.StartsWith(";636070000"))
+            if (swipeText.StartsWith(";636070000"))
             {
                 Problem = 0;
             }
 
-            if (mag_STRI.StartsWith(";636066000"))
+            if (swipeText.StartsWith(";636066000"))
             {
                 Problem = 0;
             }
 
-            if (mag_STRI.StartsWith(";636065000"))
+            if (swipeText.StartsWith(";636065000"))
             {
                 Problem = 0;
             }
 
-            if (mag_STRI.StartsWith(";636053000"))
+            if (swipeText.StartsWith(";636053000"))
             {
                 Problem = 0;
             }
 
-            if (mag_STRI.StartsWith(";636052000"))
+            if (swipeText.StartsWith(";636052000"))
             {
                 Problem = 0;
             }
 
-            if (mag_STRI.StartsWith(";636051000"))
+            if (swipeText.StartsWith(";636051000"))
             {
                 Problem = 0;
             }
 
-            if (mag_STRI.StartsWith(";636064000"))
+            if (swipeText.StartsWith(";636064000"))
             {
                 Problem = 0;
             }
 
-            if (mag_STRI.StartsWith(";636062000"))
+            if (swipeText.StartsWith(";636062000"))
             {
                 Problem = 0;
             }
 
-            if (mag_STRI.StartsWith(";636061000"))
+            if (swipeText.StartsWith(";636061000"))
             {
                 Problem = 0;
             }
 
-            if (mag_STRI.StartsWith(";636060000"))
+            if (swipeText.StartsWith(";636060000"))
             {
                 Problem = 0;
             }
 
-            if (mag_STRI.StartsWith(";636023000"))
+            if (swipeText.StartsWith(";636023000"))
             {
                 Problem = 2;
             }
 
-            if (mag_STRI.StartsWith(";636067000"))
+            if (swipeText.StartsWith(";636067000"))
             {
                 Problem = 2;
             }
 
-            if (mag_STRI.StartsWith(";636063000"))
+            if (swipeText.StartsWith(";636063000"))
             {
                 Problem = 3;
             }
 
-            if (mag_STRI.StartsWith(";636068000"))
+            if (swipeText.StartsWith(";636068000"))
             {
                 Problem = 4;
             }
 
-            if (mag_STRI.StartsWith(";636069000"))
+            if (swipeText.StartsWith(";636069000"))
             {
                 Problem = 4;
             }
 
-            if (mag_STRI.StartsWith(";636908700"))
+            if (swipeText.StartsWith(";636908700"))
             {
                 Problem = 4;
             }
 
-            if (mag_STRI.StartsWith(";636021600"))
+            if (swipeText.StartsWith(";636021600"))
             {
                 Problem = 4;
             }
 
-            if (mag_STRI.StartsWith(";636806200"))
+            if (swipeText.StartsWith(";636806200"))
             {
                 Problem = 4;
             }
 
-            if (mag_STRI.Length < 10)
+            if (swipeText.Length < 10)
             {
                 Problem = 1;
             }
@@ -1191,8 +1188,7 @@ namespace MagLibTest
         /// </summary>
         public static byte[] StrToByteArray(string str)
         {
-            ASCIIEncoding encoding = new System.Text.ASCIIEncoding();
-            return encoding.GetBytes(str);
+            return Encoding.ASCII.GetBytes(str);
         }
 
         /// <summary>
