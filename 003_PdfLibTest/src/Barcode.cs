@@ -300,7 +300,7 @@ namespace PdfLibTest
         /// dataBuffer. Parsing runs only when the text starts with a listed prefix. Returns the
         /// same code it stores in Problem. A null buffer throws at the GetString call below.
         /// </summary>
-        public int Parse417(byte[] buf1_x)
+        public int Parse417(byte[] scan)
         {
             State_DL = "";
             City_DL = "";
@@ -325,7 +325,6 @@ namespace PdfLibTest
             Country_DL = "";
             Race_DL = "";
             DocIssDate_DL = "";
-            Country_DL = "";
             Addr2_DL = "";
             Rank_DL = "";
             SSN_DL = "";
@@ -334,7 +333,7 @@ namespace PdfLibTest
             Crypto3 = "";
             // This first decode only locates the header marker. ASCIIEncoding yields one char per
             // byte, so char indices equal byte indices.
-            rawText = new System.Text.ASCIIEncoding().GetString(buf1_x, 0, buf1_x.Length);
+            rawText = new System.Text.ASCIIEncoding().GetString(scan, 0, scan.Length);
             // The header is skipped only when the marker starts exactly at character 28. Any other
             // position, or no marker, leaves the buffer whole.
             if (rawText.IndexOf(@". ~EBR100") == 28)
@@ -345,9 +344,9 @@ namespace PdfLibTest
             {
                 headerOffset = 0;
             }
-            byte[] o = new byte[buf1_x.Length - headerOffset];
+            byte[] stripped = new byte[scan.Length - headerOffset];
 
-            System.Array.Copy(buf1_x, headerOffset, o, 0, buf1_x.Length - headerOffset);
+            System.Array.Copy(scan, headerOffset, stripped, 0, scan.Length - headerOffset);
             System.Array.Clear(dataBuffer, 0, dataBuffer.Length);
             System.Array.Clear(fieldBuffer, 0, fieldBuffer.Length);
             System.Array.Clear(shortBufferA, 0, shortBufferA.Length);
@@ -362,16 +361,16 @@ namespace PdfLibTest
             PDF_String = "";
             Problem = 0;
 			unrecognized = true;
-            rawText = new System.Text.ASCIIEncoding().GetString(o, 0, o.Length);
+            rawText = new System.Text.ASCIIEncoding().GetString(stripped, 0, stripped.Length);
             PDF_String = rawText;
 
             // Input past 2000 bytes never reaches dataBuffer, but it stays in rawText. A field
             // found beyond that point makes Array.Copy throw, which ParseElements reports as
             // Problem 1.
-            int copyLength = Math.Min(o.Length, dataBuffer.Length);
+            int copyLength = Math.Min(stripped.Length, dataBuffer.Length);
             for (i = 0; i < copyLength; i++)
             {
-                dataBuffer[i] = o[i];
+                dataBuffer[i] = stripped[i];
                 // Embedded zero bytes become spaces so BytesToString does not stop early. Bytes
                 // past copyLength stay zero from the Clear above.
                 if (dataBuffer[i] == nullByte)
@@ -381,8 +380,7 @@ namespace PdfLibTest
             }
 
             #region all the config's
-            // Each prefix test runs independently. A prefix that appears twice simply parses twice
-            // with the same result.
+            // Each prefix test runs independently.
             if (rawText.StartsWith(@"63601101") || rawText.StartsWith(@"60422601"))
             {
                 unrecognized = false;
@@ -419,11 +417,6 @@ namespace PdfLibTest
                 unrecognized = false;
                 Problem = ParseElements(dataBuffer, rawText);
             }
-            if (rawText.StartsWith(@"63600401"))
-            {
-                unrecognized = false;
-                Problem = ParseElements(dataBuffer, rawText);
-            }
             if (rawText.StartsWith(@"63748301"))
             {
                 unrecognized = false;
@@ -433,7 +426,7 @@ namespace PdfLibTest
             {
                 // Unknown card: all fields keep the empty values set at the top.
                 Problem = 0x00000800;
-                System.Array.Clear(dataBuffer, 0, 2000);
+                System.Array.Clear(dataBuffer, 0, dataBuffer.Length);
                 rawText = "";
                 return Problem;
             }
@@ -443,19 +436,19 @@ namespace PdfLibTest
 
         /// <summary>
         /// Fills street, city and state, each from a primary element with one fallback element, and
-        /// sets one flag bit per field that stays unread. The separator is byte 1 of o.
+        /// sets one flag bit per field that stays unread. The separator is byte 1 of data.
         /// </summary>
-        private static int ParseElements(byte[] o, string text)
+        private static int ParseElements(byte[] data, string text)
         {
             Problem = 0;
 
             int i, j, k;
-            // o is always the 2000-byte dataBuffer, so index 1 exists.
-            char DATAELEMENTSEPARATOR = (char)o[1];	//init it to something so we never get an error
+            // data is always the 2000-byte dataBuffer, so index 1 exists.
+            char DATAELEMENTSEPARATOR = (char)data[1];	//init it to something so we never get an error
 
             try
             {
-                byte[] str1 = new byte[80];
+                byte[] street = new byte[80];
                 // Searching for separator plus ID avoids matching the ID inside another value.
                 i = text.IndexOf(DATAELEMENTSEPARATOR + @"DAG");		//compare the whole thing so we don't get a false match
                 if (i != -1)
@@ -468,16 +461,16 @@ namespace PdfLibTest
 
                     // Longer values are truncated to 80 bytes. When j is -1, k is negative, and
                     // the check below keeps it out of Array.Copy.
-                    if (k > str1.Length)
+                    if (k > street.Length)
                     {
-                        k = str1.Length;
+                        k = street.Length;
                     }
 
                     // An empty value counts as missing, so the fallback element is tried.
                     if (j != -1 && k != 0)
                     {
-                        System.Array.Copy(o, i, str1, 0, k);
-                        Addr_DL = BytesToString(str1);
+                        System.Array.Copy(data, i, street, 0, k);
+                        Addr_DL = BytesToString(street);
                     }
                     else
                     {
@@ -498,18 +491,18 @@ namespace PdfLibTest
                         j = text.IndexOf(DATAELEMENTSEPARATOR, i);
                         k = j - i;
 
-                        if (k > str1.Length)
+                        if (k > street.Length)
                         {
-                            k = str1.Length;
+                            k = street.Length;
                         }
 
-                        // The fallback accepts an empty value. str1 is still all zeros because the
+                        // The fallback accepts an empty value. street is still all zeros because the
                         // primary copied nothing, so Addr_DL becomes empty and the flag is
                         // cleared.
                         if (j != -1)
                         {
-                            System.Array.Copy(o, i, str1, 0, k);
-                            Addr_DL = BytesToString(str1);
+                            System.Array.Copy(data, i, street, 0, k);
+                            Addr_DL = BytesToString(street);
                             // The bit is known to be set inside this branch, so XOR clears it.
                             Problem ^= 0x000004;
                         }
@@ -518,7 +511,7 @@ namespace PdfLibTest
 
                 // City is capped at 25 bytes. It follows the same primary and fallback pattern as
                 // the street, with flag 0x08.
-                byte[] str2 = new byte[25];
+                byte[] city = new byte[25];
                 i = text.IndexOf(DATAELEMENTSEPARATOR + @"DAI");
                 if (i != -1)
                 {
@@ -526,15 +519,15 @@ namespace PdfLibTest
                     j = text.IndexOf(DATAELEMENTSEPARATOR, i);
                     k = j - i;
 
-                    if (k > str2.Length)
+                    if (k > city.Length)
                     {
-                        k = str2.Length;
+                        k = city.Length;
                     }
 
                     if (j != -1 && j - i != 0)
                     {
-                        System.Array.Copy(o, i, str2, 0, k);
-                        City_DL = BytesToString(str2);
+                        System.Array.Copy(data, i, city, 0, k);
+                        City_DL = BytesToString(city);
                     }
                     else
                     {
@@ -556,22 +549,22 @@ namespace PdfLibTest
                         j = text.IndexOf(DATAELEMENTSEPARATOR, i);
                         k = j - i;
 
-                        if (k > str2.Length)
+                        if (k > city.Length)
                         {
-                            k = str2.Length;
+                            k = city.Length;
                         }
 
                         if (j != -1)
                         {
-                            System.Array.Copy(o, i, str2, 0, k);
-                            City_DL = BytesToString(str2);
+                            System.Array.Copy(data, i, city, 0, k);
+                            City_DL = BytesToString(city);
                             Problem ^= 0x000008;
                         }
                     }
                 }
 
                 // State is capped at 5 bytes, with flag 0x10.
-                byte[] str3 = new byte[5];
+                byte[] state = new byte[5];
                 i = text.IndexOf(DATAELEMENTSEPARATOR + @"DAJ");
                 if (i != -1)
                 {
@@ -579,15 +572,15 @@ namespace PdfLibTest
                     j = text.IndexOf(DATAELEMENTSEPARATOR, i);
                     k = j - i;
 
-                    if (k > str3.Length)
+                    if (k > state.Length)
                     {
-                        k = str3.Length;
+                        k = state.Length;
                     }
 
                     if (j != -1 && j - i != 0)
                     {
-                        System.Array.Copy(o, i, str3, 0, k);
-                        State_DL = BytesToString(str3);
+                        System.Array.Copy(data, i, state, 0, k);
+                        State_DL = BytesToString(state);
                     }
                     else
                     {
@@ -608,15 +601,15 @@ namespace PdfLibTest
                         j = text.IndexOf(DATAELEMENTSEPARATOR, i);
                         k = j - i;
 
-                        if (k > str3.Length)
+                        if (k > state.Length)
                         {
-                            k = str3.Length;
+                            k = state.Length;
                         }
 
                         if (j != -1)
                         {
-                            System.Array.Copy(o, i, str3, 0, k);
-                            State_DL = BytesToString(str3);
+                            System.Array.Copy(data, i, state, 0, k);
+                            State_DL = BytesToString(state);
                             Problem ^= 0x000010;
                         }
                     }
@@ -694,7 +687,7 @@ namespace PdfLibTest
             string result = "";
             for (int i = 0; i < source.Length; i++)
             {
-                if (source[i] == 0x00)
+                if (source[i] == nullByte)
                 {
                     break;
                 }
@@ -704,8 +697,7 @@ namespace PdfLibTest
                 }
                 result += (char)source[i];
             }
-            result = result.Trim();
-            return result;
+            return result.Trim();
         }
 
         static Barcode()
