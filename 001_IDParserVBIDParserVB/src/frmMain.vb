@@ -11,7 +11,7 @@ Partial Public Class frmMain
     Dim bc As Barcode
 
     Public Shared comport As New SerialPort
-    Public Shared portz As String
+    Public Shared portName As String
 
     Dim stateP_DL As String
     Dim cityP_DL As String
@@ -37,11 +37,11 @@ Partial Public Class frmMain
     Dim buff As Byte() = New Byte(1999) {}
     Dim Rawbuff As Byte() = New Byte(1999) {}
     Dim displaystring As String
-    Dim ss1 As Integer = 0
-    Dim ss2 As Integer = 1
-    Dim ss3 As Integer = 2
-    Dim MBD As Integer = 3
-    Dim d1 As Date = DateTime.Now
+    Dim sohIndex As Integer = 0
+    Dim stxIndex As Integer = 1
+    Dim codeIdIndex As Integer = 2
+    Dim codeTypeIndex As Integer = 3
+    Dim lastReceived As Date = DateTime.Now
 
     Public Sub New()
         'This call is required by the designer.
@@ -60,7 +60,7 @@ Partial Public Class frmMain
         s = s.Replace(" ", "")
         Dim buffer As Byte() = New Byte(((s.Length / 2) - 1)) {}
         For i As Integer = 0 To s.Length - 1 Step 2
-            buffer(i / 2) = CType(Convert.ToByte(s.Substring(i, 2), 16), Byte)
+            buffer(i / 2) = Convert.ToByte(s.Substring(i, 2), 16)
         Next
         Return buffer
     End Function 'HexStringToByteArray
@@ -81,12 +81,12 @@ Partial Public Class frmMain
         Dim buffer As Byte() = New Byte((bytes) - 1) {}
         comport.Read(buffer, 0, bytes)
         ReaderBuffMgr.DataBuilder(buffer, Environment.TickCount)
-        d1 = DateTime.Now
+        lastReceived = DateTime.Now
 
         ' Runs on the serial port's thread. A frame is handled only once its first four bytes
         ' match and the byte at PrevLng - 1 is 4. Keep the header tests ahead of the trailing-byte
         ' test: AndAlso then reads the PrevLng - 1 index only after the header has matched.
-        If ReaderBuffMgr.RawBytes(ss1) = 1 AndAlso ReaderBuffMgr.RawBytes(ss2) = 2 AndAlso ReaderBuffMgr.RawBytes(ss3) = 93 AndAlso ReaderBuffMgr.RawBytes(MBD) = 76 AndAlso ReaderBuffMgr.RawBytes(ReaderBuffMgr.PrevLng - 1) = 4 Then
+        If ReaderBuffMgr.RawBytes(sohIndex) = 1 AndAlso ReaderBuffMgr.RawBytes(stxIndex) = 2 AndAlso ReaderBuffMgr.RawBytes(codeIdIndex) = 93 AndAlso ReaderBuffMgr.RawBytes(codeTypeIndex) = 76 AndAlso ReaderBuffMgr.RawBytes(ReaderBuffMgr.PrevLng - 1) = 4 Then
             Array.Resize(buff, ReaderBuffMgr.PrevLng - 4)
             ReaderBuffMgr.RawBytes(ReaderBuffMgr.PrevLng) = 0
             Array.Copy(ReaderBuffMgr.RawBytes, 4, buff, 0, ReaderBuffMgr.PrevLng - 4)
@@ -111,7 +111,7 @@ Partial Public Class frmMain
 
         ' Same frame shape as above, but a fourth byte of 77 routes the data to the magstripe
         ' parser.
-        If ReaderBuffMgr.RawBytes(ss1) = 1 AndAlso ReaderBuffMgr.RawBytes(ss2) = 2 AndAlso ReaderBuffMgr.RawBytes(ss3) = 93 AndAlso ReaderBuffMgr.RawBytes(MBD) = 77 AndAlso ReaderBuffMgr.RawBytes(ReaderBuffMgr.PrevLng - 1) = 4 Then
+        If ReaderBuffMgr.RawBytes(sohIndex) = 1 AndAlso ReaderBuffMgr.RawBytes(stxIndex) = 2 AndAlso ReaderBuffMgr.RawBytes(codeIdIndex) = 93 AndAlso ReaderBuffMgr.RawBytes(codeTypeIndex) = 77 AndAlso ReaderBuffMgr.RawBytes(ReaderBuffMgr.PrevLng - 1) = 4 Then
             Array.Resize(MagBuff, ReaderBuffMgr.PrevLng - 4)
             ReaderBuffMgr.RawBytes(ReaderBuffMgr.PrevLng) = 0
             Array.Copy(ReaderBuffMgr.RawBytes, 4, MagBuff, 0, ReaderBuffMgr.PrevLng - 4)
@@ -127,7 +127,7 @@ Partial Public Class frmMain
 
         End If
         ' This header marks a failed read. The frame is dropped and no parser runs.
-        If ReaderBuffMgr.RawBytes(ss1) = 1 AndAlso ReaderBuffMgr.RawBytes(ss2) = 2 AndAlso ReaderBuffMgr.RawBytes(ss3) = 78 AndAlso ReaderBuffMgr.RawBytes(MBD) = 82 AndAlso ReaderBuffMgr.RawBytes(ReaderBuffMgr.PrevLng - 1) = 4 Then
+        If ReaderBuffMgr.RawBytes(sohIndex) = 1 AndAlso ReaderBuffMgr.RawBytes(stxIndex) = 2 AndAlso ReaderBuffMgr.RawBytes(codeIdIndex) = 78 AndAlso ReaderBuffMgr.RawBytes(codeTypeIndex) = 82 AndAlso ReaderBuffMgr.RawBytes(ReaderBuffMgr.PrevLng - 1) = 4 Then
             ReaderBuffMgr.PrevLng = 0
             ReaderBuffMgr.count = 0
             displaystring = vbCrLf + " Bad Barcode Read, Try Again"
@@ -147,12 +147,12 @@ Partial Public Class frmMain
         txtOutput.Text = displaystring
     End Sub
     Private Sub btnMagTest_Click(sender As Object, e As EventArgs) Handles btnMagTest.Click
-        Dim B1 As Byte() = HexStringToByteArray("25 4E 59 41 4C 42 41 4E 59 5E 54 4F 4B 45 4E 57 4F 52 4B 53 24 4A 4F 45 34 24 54 5E 38 33 34 20 43 4F 4E 43 48 20 53 48 45 4C 4C 20 52 44 20 20 20 20 23 39 30 31 5E 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 3F 3B 36 33 36 30 31 30 30 33 32 34 31 36 38 33 36 33 31 33 37 3D 30 37 30 32 31 39 38 34 39 39 30 34 30 3D 3F 25 21 20 31 32 33 34 34 30 30 30 30 20 20 45 20 42 20 20 20 20 20 20 20 20 20 20 20 20 20 31 35 30 36 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 4E 2F 26 2B 47 47 30 30 30 30 30 3F")
+        Dim sample As Byte() = HexStringToByteArray("25 4E 59 41 4C 42 41 4E 59 5E 54 4F 4B 45 4E 57 4F 52 4B 53 24 4A 4F 45 34 24 54 5E 38 33 34 20 43 4F 4E 43 48 20 53 48 45 4C 4C 20 52 44 20 20 20 20 23 39 30 31 5E 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 3F 3B 36 33 36 30 31 30 30 33 32 34 31 36 38 33 36 33 31 33 37 3D 30 37 30 32 31 39 38 34 39 39 30 34 30 3D 3F 25 21 20 31 32 33 34 34 30 30 30 30 20 20 45 20 42 20 20 20 20 20 20 20 20 20 20 20 20 20 31 35 30 36 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 4E 2F 26 2B 47 47 30 30 30 30 30 3F")
 
         ' The buffer is resized to the exact sample length because the parser receives the whole
         ' array.
-        Array.Resize(MagBuff, B1.Length)
-        Array.Copy(B1, 0, MagBuff, 0, B1.Length)
+        Array.Resize(MagBuff, sample.Length)
+        Array.Copy(sample, 0, MagBuff, 0, sample.Length)
         Try
             ' This is called from the UI thread, so Invoke runs SendMAG directly. It keeps the
             ' same path and error handling as a frame from the port.
@@ -164,9 +164,9 @@ Partial Public Class frmMain
         Me.Invoke(New EventHandler(AddressOf SetText))
     End Sub
     Private Sub btnPdfTest_Click(sender As Object, e As EventArgs) Handles btnPdfTest.Click
-        Dim B1 As Byte() = HexStringToByteArray("40 0A 1C 0D 41 41 4D 56 41 33 36 30 30 31 30 30 31 44 4C 30 30 31 32 33 34 35 36 44 4C 0A 44 41 41 54 4F 4B 45 4E 57 4F 52 4B 53 40 54 4F 4D 40 54 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 0A 44 41 47 34 34 20 45 20 39 39 54 48 20 53 54 20 41 50 54 20 39 30 31 0A 44 41 49 4E 45 57 20 59 4F 52 4B 20 20 20 20 20 20 20 0A 44 41 4A 4E 59 0A 44 41 4B 31 30 31 32 38 20 20 20 20 20 20 0A 44 41 51 33 36 32 38 33 32 35 31 32 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 0A 20 44 42 42 31 39 38 37 30 38 30 32 0A 44 42 44 32 30 30 30 31 30 30 34 0A 44 42 41 32 30 31 33 30 35 30 37 0A 44 41 52 44 4D 20 20 0A 44 41 53 20 20 20 20 20 20 20 20 20 20 0A 44 41 54 20 20 20 20 20 20 0A 44 42 43 4D 0A 44 41 55 36 30 32 0A 44 41 59 42 52 20 0A 44 42 4B 20 20 20 20 20 20 20 20 20 0A 44 42 48 20 20 20 20 20 20 20 20 20 20 0D")
-        Array.Resize(buff, B1.Length)
-        Array.Copy(B1, buff, B1.Length)
+        Dim sample As Byte() = HexStringToByteArray("40 0A 1C 0D 41 41 4D 56 41 33 36 30 30 31 30 30 31 44 4C 30 30 31 32 33 34 35 36 44 4C 0A 44 41 41 54 4F 4B 45 4E 57 4F 52 4B 53 40 54 4F 4D 40 54 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 0A 44 41 47 34 34 20 45 20 39 39 54 48 20 53 54 20 41 50 54 20 39 30 31 0A 44 41 49 4E 45 57 20 59 4F 52 4B 20 20 20 20 20 20 20 0A 44 41 4A 4E 59 0A 44 41 4B 31 30 31 32 38 20 20 20 20 20 20 0A 44 41 51 33 36 32 38 33 32 35 31 32 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 20 0A 20 44 42 42 31 39 38 37 30 38 30 32 0A 44 42 44 32 30 30 30 31 30 30 34 0A 44 42 41 32 30 31 33 30 35 30 37 0A 44 41 52 44 4D 20 20 0A 44 41 53 20 20 20 20 20 20 20 20 20 20 0A 44 41 54 20 20 20 20 20 20 0A 44 42 43 4D 0A 44 41 55 36 30 32 0A 44 41 59 42 52 20 0A 44 42 4B 20 20 20 20 20 20 20 20 20 0A 44 42 48 20 20 20 20 20 20 20 20 20 20 0D")
+        Array.Resize(buff, sample.Length)
+        Array.Copy(sample, buff, sample.Length)
         Try
             Me.Invoke(New EventHandler(AddressOf SendPDF))
         Catch
@@ -350,7 +350,7 @@ Partial Public Class frmMain
             comport.Parity = Parity.None
             ' A port that is not chosen yet fails here and is reported like a failed Open.
             Try
-                comport.PortName = portz
+                comport.PortName = portName
                 comport.Open()
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Port already in use")
@@ -372,15 +372,15 @@ Partial Public Class frmMain
     Private Sub btnTest2_Click(sender As Object, e As EventArgs) Handles btnTest2.Click
         ' With the port closed the click does nothing. Any reply is handled in port_DataReceived.
         If (comport.IsOpen) Then
-            Dim B1 As Byte() = HexStringToByteArray("01 3C 54 58 50 49 4E 47 3A 3E 04")
-            comport.Write(B1, 0, B1.Length)
+            Dim command As Byte() = HexStringToByteArray("01 3C 54 58 50 49 4E 47 3A 3E 04")
+            comport.Write(command, 0, command.Length)
         End If
     End Sub
     Private Sub btnProgram_Click(sender As Object, e As EventArgs) Handles btnProgram.Click
         ' Nothing is sent unless the port is open. The reply arrives through port_DataReceived.
         If (comport.IsOpen) Then
-            Dim B1 As Byte() = HexStringToByteArray("01 3C 4E 4F 52 45 41 44 3D 31 3E 3C 50 52 45 43 49 44 3D 31 3E 3C 50 52 45 46 49 58 3D 5B 53 4F 48 5D 5B 53 54 58 5D 3E 3C 53 55 46 46 49 58 3D 5B 45 54 58 5D 5B 45 4F 54 5D 3E 3C 53 45 52 49 41 4C 3A 3E 04")
-            comport.Write(B1, 0, B1.Length)
+            Dim command As Byte() = HexStringToByteArray("01 3C 4E 4F 52 45 41 44 3D 31 3E 3C 50 52 45 43 49 44 3D 31 3E 3C 50 52 45 46 49 58 3D 5B 53 4F 48 5D 5B 53 54 58 5D 3E 3C 53 55 46 46 49 58 3D 5B 45 54 58 5D 5B 45 4F 54 5D 3E 3C 53 45 52 49 41 4C 3A 3E 04")
+            comport.Write(command, 0, command.Length)
         End If
     End Sub
 End Class

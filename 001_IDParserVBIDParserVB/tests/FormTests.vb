@@ -67,7 +67,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub OpenPort_without_a_chosen_port_reports_it_and_stays_closed()
-        frmMain.portz = Nothing
+        frmMain.portName = Nothing
         Dim shown As String = Nothing
         Using form = ShownMain(), closer As New Timer With {.Interval = 100}
             ' Closes the message box, which waits for a click.
@@ -94,7 +94,7 @@ Public Class FormTests
             Click(form, "btnOK")
         End Using
 
-        Assert.Equal("/dev/ttyUSB7", frmMain.portz)
+        Assert.Equal("/dev/ttyUSB7", frmMain.portName)
     End Sub
 
 End Class
