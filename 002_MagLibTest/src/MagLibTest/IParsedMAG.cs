@@ -1,6 +1,4 @@
 using System.Runtime.InteropServices;
-using System.Runtime.CompilerServices;
-using MagLibTest;
 
 namespace MagLibTest
 {
